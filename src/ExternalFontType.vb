@@ -5,17 +5,16 @@ Imports System.Runtime.InteropServices
 
 Module ExternalFontType
     Public Function GetFont(ByVal aAssembly As System.Reflection.Assembly, ByVal strFontName As String, ByVal intFontSize As Integer, ByVal fsFontStyle As FontStyle) As Font
-        Using pfcMemoryFont As New PrivateFontCollection()
-            Dim bFontData As Byte() = bRawFontData(aAssembly, strFontName)
-            ' AddMemoryFont accepts only an unmanaged pointer, so the resource bytes are copied
-            ' into unmanaged memory first.
-            Dim pFontData As IntPtr = Marshal.AllocCoTaskMem(bFontData.Length)
-            Marshal.Copy(bFontData, 0, pFontData, bFontData.Length)
+        Dim pfcMemoryFont As New PrivateFontCollection()
+        Dim bFontData As Byte() = bRawFontData(aAssembly, strFontName)
+        ' AddMemoryFont accepts only an unmanaged pointer, so the resource bytes are copied
+        ' into unmanaged memory first.
+        Dim pFontData As IntPtr = Marshal.AllocCoTaskMem(bFontData.Length)
+        Marshal.Copy(bFontData, 0, pFontData, bFontData.Length)
 
-            pfcMemoryFont.AddMemoryFont(pFontData, bFontData.Length)
-            Marshal.FreeCoTaskMem(pFontData)
-            Return New Font(pfcMemoryFont.Families(0), intFontSize, fsFontStyle)
-        End Using
+        pfcMemoryFont.AddMemoryFont(pFontData, bFontData.Length)
+        Marshal.FreeCoTaskMem(pFontData)
+        Return New Font(pfcMemoryFont.Families(0), intFontSize, fsFontStyle)
     End Function
     Private Function bRawFontData(ByVal aAssembly As System.Reflection.Assembly, ByVal strFontName As String) As Byte()
         Using fsFontStream As Stream = aAssembly.GetManifestResourceStream(strFontName)
