@@ -4,6 +4,8 @@ Imports System.IO
 Imports System.Runtime.InteropServices
 
 Module ExternalFontType
+    ' A font is usable only while its collection lives, so each collection is kept.
+    Private ReadOnly lstMemoryFonts As New List(Of PrivateFontCollection)
     Public Function GetFont(ByVal aAssembly As System.Reflection.Assembly, ByVal strFontName As String, ByVal intFontSize As Integer, ByVal fsFontStyle As FontStyle) As Font
         Dim pfcMemoryFont As New PrivateFontCollection()
         Dim bFontData As Byte() = bRawFontData(aAssembly, strFontName)
@@ -14,6 +16,7 @@ Module ExternalFontType
 
         pfcMemoryFont.AddMemoryFont(pFontData, bFontData.Length)
         Marshal.FreeCoTaskMem(pFontData)
+        lstMemoryFonts.Add(pfcMemoryFont)
         Return New Font(pfcMemoryFont.Families(0), intFontSize, fsFontStyle)
     End Function
     Private Function bRawFontData(ByVal aAssembly As System.Reflection.Assembly, ByVal strFontName As String) As Byte()
