@@ -7,6 +7,8 @@ Public Class ExternalFontTypeTests
         Assert.Equal("DejaVu Serif", fntSerif.FontFamily.Name)
         Assert.Equal(14.0F, fntSerif.Size)
         Assert.Equal(FontStyle.Bold, fntSerif.Style)
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
         Using bmpCanvas As New Bitmap(80, 30), gCanvas As Graphics = Graphics.FromImage(bmpCanvas)
             gCanvas.DrawString("Update", fntSerif, Brushes.Black, 0, 0)
         End Using
