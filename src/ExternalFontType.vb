@@ -11,11 +11,11 @@ Module ExternalFontType
         Dim bFontData As Byte() = bRawFontData(aAssembly, strFontName)
         ' AddMemoryFont accepts only an unmanaged pointer, so the resource bytes are copied
         ' into unmanaged memory first.
+        ' GDI+ may read that memory while the collection lives, so it is kept.
         Dim pFontData As IntPtr = Marshal.AllocCoTaskMem(bFontData.Length)
         Marshal.Copy(bFontData, 0, pFontData, bFontData.Length)
 
         pfcMemoryFont.AddMemoryFont(pFontData, bFontData.Length)
-        Marshal.FreeCoTaskMem(pFontData)
         lstMemoryFonts.Add(pfcMemoryFont)
         Return New Font(pfcMemoryFont.Families(0), intFontSize, fsFontStyle)
     End Function
